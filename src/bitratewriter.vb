@@ -743,6 +743,8 @@ Public Class bitratewriter
                     treatedfilepath = (Microsoft.VisualBasic.Left(wipped_object, slashpos)) + treatedfilepath
                     FileSystem.Rename(wipped_object, treatedfilepath)
                 Catch ex As Exception
+                    ' A rename to the unchanged name fails silently, as in write_bitrates.
+                    If wipped_object = treatedfilepath Then Exit Try
                     MessageBox.Show((Me), "Album: " & vbCrLf & wipped_object & vbCrLf & vbCrLf & _
                         "Could not be renamed to:" & vbCrLf & treatedfilepath & vbCrLf & vbCrLf & _
                         "Possible reasons:" & vbCrLf & vbCrLf & _

@@ -1,0 +1,15 @@
+Public Class waitbox
+
+#Region " Windows Form Designer generated code "
+
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+    End Sub
+
+#End Region
+
+End Class
