@@ -100,7 +100,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
         Public Sub New()
             DropDownStyle = ComboBoxStyle.DropDownList
             Items.AddRange(Environment.GetLogicalDrives())
-            If Items.Count > 0 Then SelectedIndex = 0
         End Sub
 
         Public ReadOnly Property Drive() As String

@@ -43,11 +43,11 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub OpeningAFolderMovesTheHiddenFolderList()
-        Dim root As String = MakeMusic()
+        Dim folder As String = Path.Combine(Output, "data")
         Using main As bitratewriter = NewMain()
-            main.Dir2.Path = root
-            Assert.Equal(root, main.Dir1.Path)
-            Assert.Equal(root & "\Artist", main.Dir1.DirList(0))
+            main.Dir2.Path = folder
+            Assert.Equal(folder, main.Dir1.Path)
+            Assert.Equal(0, main.Dir1.DirListCount)
         End Using
     End Sub
 

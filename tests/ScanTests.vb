@@ -1,7 +1,13 @@
 Imports System.IO
 
 Public Class ScanTests
+    Implements IDisposable
+
     Private ReadOnly root As String = MakeMusic()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(root, True)
+    End Sub
 
     ''' <summary>Bitrates > Check bitrates on root: the listed names, and the messages shown.</summary>
     Private Function CheckBitrates(ByVal save As Boolean, ByVal messages As List(Of String)) As String()
