@@ -49,6 +49,12 @@ Public Class ScanTests
     End Sub
 
     <Fact>
+    Public Sub CheckBitratesLeavesOutAFileThatIsNoMp3()
+        File.WriteAllText(Path.Combine(root, "Scans", "notes.mp3"), "no audio")
+        Assert.DoesNotContain("Scans", String.Join("|", CheckBitrates(False, New List(Of String))))
+    End Sub
+
+    <Fact>
     Public Sub SaveWritesTheCheckedList()
         Dim messages As New List(Of String)
         CheckBitrates(True, messages)
