@@ -12,7 +12,7 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
         Public Event Change As EventHandler
 
         Public Sub New()
-            Refresh()
+            ReadFolder(m_path)
         End Sub
 
         ' Setting it to a folder that doesn't exist throws and leaves the list where it was.
@@ -23,9 +23,7 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
             Set(ByVal value As String)
                 value = value.TrimEnd("\"c, "/"c)
                 If value = "" Then value = "/"
-                m_names = ReadNames(value)
-                m_path = value
-                Refresh()
+                ReadFolder(value)
                 RaiseEvent Change(Me, EventArgs.Empty)
             End Set
         End Property
@@ -42,12 +40,8 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
             End Get
         End Property
 
-        ' Re-reads the folder: the first entry stands for the parent folder, then the subfolders.
         Public Overrides Sub Refresh()
-            m_names = ReadNames(m_path)
-            Items.Clear()
-            Items.Add("..")
-            Items.AddRange(m_names)
+            ReadFolder(m_path)
             MyBase.Refresh()
         End Sub
 
@@ -60,14 +54,19 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
             MyBase.OnDoubleClick(e)
         End Sub
 
-        Private Shared Function ReadNames(ByVal folder As String) As String()
+        ' Lists an entry for the parent folder, then the subfolders in name order.
+        Private Sub ReadFolder(ByVal folder As String)
             Dim names As New List(Of String)
             For Each subfolder As System.IO.DirectoryInfo In New System.IO.DirectoryInfo(folder).GetDirectories()
                 names.Add(subfolder.Name)
             Next
             names.Sort(StringComparer.OrdinalIgnoreCase)
-            Return names.ToArray()
-        End Function
+            m_path = folder
+            m_names = names.ToArray()
+            Items.Clear()
+            Items.Add("..")
+            Items.AddRange(m_names)
+        End Sub
     End Class
 
     Public Class FileListBox
