@@ -267,12 +267,17 @@ Public Class bitratewriter
                             filename = List1.Items(x) & "\" & filename
 
                             hasbitrate = ""
-                            file.ReadFile(filename)
+                            ' A file that can't be read is passed over; the album's other files
+                            ' are still read.
+                            Try
+                                file.ReadFile(filename)
+                            Catch
+                                Continue For
+                            End Try
                             hasbitrate = file.MPEGHeader.Bitrate
 
-                            ' has_vbr is reassigned for every file, so a header VBR flag from an
-                            ' earlier file survives only if the checks below set it again.
-                            has_vbr = file.MPEGHeader.VBR
+                            ' One file with a VBR header makes the album VBR.
+                            If file.MPEGHeader.VBR Then has_vbr = True
 
                             If bitrate_is_vbr(hasbitrate) Then has_vbr = True
 
@@ -452,10 +457,11 @@ Public Class bitratewriter
         Next i
 
         For i = 0 To (Dir1.DirListCount - 1)
+            If hasbitrate(Dir1.DirList(i)) = valid Then Continue For
             List1.Items.Add(Dir1.DirList(i))
         Next i
 
-        If i = 0 Then
+        If List1.Items.Count = 0 Then
         Else
             j = 0
 
@@ -464,9 +470,7 @@ Public Class bitratewriter
 
                 Application.DoEvents()
                 For i = 0 To (Dir1.DirListCount - 1)
-                    ' Only folders below the first level are filtered. A tagged subfolder is not
-                    ' added, so nothing under it is walked either, while top-level folders are
-                    ' always added.
+                    ' A tagged folder is not added, so nothing under it is walked either.
                     If hasbitrate(Dir1.DirList(i)) = valid Then Continue For
                     List1.Items.Add(Dir1.DirList(i))
                 Next i
@@ -513,10 +517,14 @@ Public Class bitratewriter
                             filename = List1.Items(x) & "\" & filename
 
                             filebitrate = ""
-                            file.ReadFile(filename)
+                            Try
+                                file.ReadFile(filename)
+                            Catch
+                                Continue For
+                            End Try
                             filebitrate = file.MPEGHeader.Bitrate
 
-                            has_vbr = file.MPEGHeader.VBR
+                            If file.MPEGHeader.VBR Then has_vbr = True
 
                             If bitrate_is_vbr(filebitrate) Then has_vbr = True
 
@@ -558,8 +566,8 @@ Public Class bitratewriter
                 Else
                     For i = 1 To nrofdetectformats
                         If InStr(treatedfilepath, "vbr") > 0 Or InStr(treatedfilepath, "VBR") Then
-                            ' Unlike the other passes, this one counts up and stops at 360.
-                            For bitrate = 0 To 360
+                            ' Counting down tries longer numbers first, as in write_bitrates.
+                            For bitrate = 420 To 0 Step -1
                                 token = Replace(detectformat(i), "bitrate", Trim(Str(bitrate)))
                                 If InStr(treatedfilepath, token) > 0 Then treatedfilepath = Replace(treatedfilepath, token, "")
                             Next bitrate
@@ -834,9 +842,6 @@ Public Class bitratewriter
     End Sub
     Private Sub write_albumlist()
 
-        ' FileMode.Create overwrites any existing list at this fixed path.
-        Dim filepath As System.IO.FileStream = New System.IO.FileStream("C:\albumlist.txt", System.IO.FileMode.Create)
-        Dim streamwriter As System.IO.StreamWriter = New System.IO.StreamWriter(filepath)
         Dim o As Object
         Dim z As Boolean
         Dim i As Integer
@@ -844,31 +849,41 @@ Public Class bitratewriter
 
         Me.Cursor = Cursors.WaitCursor
 
-        For Each o In List1.Items
+        Try
+            ' FileMode.Create overwrites any existing list at this fixed path.
+            Using filepath As New System.IO.FileStream("C:\albumlist.txt", System.IO.FileMode.Create), streamwriter As New System.IO.StreamWriter(filepath)
 
-            File1.Path = o.ToString
+                For Each o In List1.Items
 
-            z = False
+                    File1.Path = o.ToString
 
-            For i = 0 To File1.Items.Count - 1
-                ' LCase makes the extension check case-insensitive, unlike the check in the write
-                ' routines.
-                If InStr(LCase(File1.Items(i)), ".mp3") Then z = True
-            Next
+                    z = False
 
-            If z = True Then
+                    For i = 0 To File1.Items.Count - 1
+                        ' LCase makes the extension check case-insensitive, unlike the check in the write
+                        ' routines.
+                        If InStr(LCase(File1.Items(i)), ".mp3") Then z = True
+                    Next
 
-                ' Lines are written relative to the selected folder.
-                linedata = Replace(o.ToString, Dir2.Path & "\", "")
+                    If z = True Then
 
-                streamwriter.WriteLine(linedata)
+                        ' Lines are written relative to the selected folder. A drive root already
+                        ' ends in a backslash.
+                        linedata = Replace(o.ToString, Dir2.Path.TrimEnd("\"c) & "\", "")
 
-            End If
+                        streamwriter.WriteLine(linedata)
 
-        Next o
-        streamwriter.Close()
-        filepath.Close()
+                    End If
 
+                Next o
+
+            End Using
+        Catch ex As Exception
+            ' For example a drive root that the user may not write to.
+            Me.Cursor = Cursors.Default
+            MessageBox.Show("The list could not be saved as C:\albumlist.txt." & vbCrLf & ex.Message, "Album list not saved")
+            Exit Sub
+        End Try
 
         Me.Cursor = Cursors.Default
 
@@ -931,6 +946,7 @@ Public Class bitratewriter
 
         bitrates(i) = ""
         nrofbitrates = i - 1
+        file.Close()
 
     End Sub
     ''' <summary>

@@ -124,8 +124,8 @@ Public Class checkbitrates
             vbrinalbum = False
             folder = ""
             currentdir = List1.Items(itemnr)
-            ' An error ends the scan of this folder's remaining files, but the bitrates
-            ' already gathered are kept and still produce a name.
+            ' An error here, such as a folder that can't be opened, ends the scan of this
+            ' folder's files; the bitrates already gathered are kept and still produce a name.
             Try
                 '-------------------------------------------------------------------------------
                 ' Try loop prevents the program from halting, when for some reason
@@ -141,11 +141,16 @@ Public Class checkbitrates
                         If InStr(filename, ".mp3") Or InStr(filename, ".MP3") Then
                             filename = List1.Items(itemnr) & "\" & filename
                             act = ""
-                            Mp3_file1.ReadFile(filename)
+                            ' A file that can't be read is passed over; the folder's other files
+                            ' are still read.
+                            Try
+                                Mp3_file1.ReadFile(filename)
+                            Catch
+                                Continue For
+                            End Try
                             act = Mp3_file1.MPEGHeader.Bitrate
-                            ' This file's header flag replaces the value from the previous
-                            ' file. The bitrate checks below can set it back to True.
-                            vbrinalbum = Mp3_file1.MPEGHeader.VBR
+                            ' One file with a VBR header makes the album VBR.
+                            If Mp3_file1.MPEGHeader.VBR Then vbrinalbum = True
                             If bitratewriter1.bitrate_is_vbr(act) = True Then
                                 vbrinalbum = True
                             End If
@@ -211,7 +216,7 @@ Public Class checkbitrates
                         '  Remove all detected vbr stuff
                         '-----------------------------------------------------------------------
                         If InStr(folder, "vbr") > 0 Or InStr(folder, "VBR") Then
-                            For bitratenr = 0 To 360
+                            For bitratenr = 420 To 0 Step -1
                                 filedetected = Replace(bitratewriter.detectformat(formatnr), "bitrate", Trim(Str(bitratenr)))
                                 If InStr(folder, filedetected) > 0 Then
                                     folder = Replace(folder, filedetected, "")
@@ -246,7 +251,7 @@ Public Class checkbitrates
                     Next bitratenr
                     ' vertoshv is always True, so this tests whether VBR was seen. VBR wins
                     ' over an equal low and high, and writeformat(2) uses highbitrate, which
-                    ' the VBR checks above made equal to lowbitrate.
+                    ' the rate checks above make equal to lowbitrate when a rate is not listed.
                     If lowbitrate = highbitrate Or vbrinalbum = vertoshv Then
                         If vbrinalbum = vertoshv Then
                             replacewith = Replace(bitratewriter.writeformat(2), "bitrate", highbitrate)
@@ -269,7 +274,7 @@ Public Class checkbitrates
                 ' Strips the selected folder so entries are relative. With vertv "D:\Music"
                 ' and folder2 "D:\Music\Artist\" this gives "Artist\Album...". An album
                 ' directly in vertv gets no prefix.
-                folders.Items.Add(Replace(folder2, vertv + "\", "") + folder)
+                folders.Items.Add(Replace(folder2, vertv.TrimEnd("\"c) + "\", "") + folder)
                 folders.Refresh()
             End If
         Next itemnr
@@ -293,22 +298,27 @@ Public Class checkbitrates
         '-------------------------------------------------------------------------------
         ' This procedure writes the list of dirs to c:\checked albums.txt
         '-------------------------------------------------------------------------------
-        Dim fs As New System.IO.FileStream("C:\checked albums.txt", FileMode.Create)
         Dim albumitem As Object
         Dim albumline As String
-        Dim way_out As New System.IO.StreamWriter(fs)
         Me.Cursor = Cursors.WaitCursor
-        way_out.WriteLine("")
-        way_out.WriteLine(Label2.Text)
-        way_out.WriteLine("")
-        ' folders is Sorted, so the file lists albums in sorted order after the header lines.
-        For Each albumitem In folders.Items
-            albumline = albumitem.ToString
-            way_out.WriteLine(albumline)
-        Next
-        ' Closing the writer flushes its buffer into fs before the stream is closed.
-        way_out.Close()
-        fs.Close()
+        Try
+            ' Disposing the writer flushes its buffer into fs before the stream is closed.
+            Using fs As New System.IO.FileStream("C:\checked albums.txt", FileMode.Create), way_out As New System.IO.StreamWriter(fs)
+                way_out.WriteLine("")
+                way_out.WriteLine(Label2.Text)
+                way_out.WriteLine("")
+                ' folders is Sorted, so the file lists albums in sorted order after the header lines.
+                For Each albumitem In folders.Items
+                    albumline = albumitem.ToString
+                    way_out.WriteLine(albumline)
+                Next
+            End Using
+        Catch ex As Exception
+            ' For example a drive root that the user may not write to.
+            Me.Cursor = Cursors.Default
+            MsgBox("The list could not be saved as C:\checked albums.txt." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "Album list not saved")
+            Exit Sub
+        End Try
         Me.Cursor = Cursors.Default
         MsgBox("The list with checked albums from the selected directory is" & vbCrLf & "saved as C:\checked albums.txt.", MsgBoxStyle.OkOnly, "Album list saved")
     End Sub

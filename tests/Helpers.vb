@@ -34,9 +34,20 @@ Public Module Helpers
         Return root
     End Function
 
-    Private Sub Put(ByVal root As String, ByVal folder As String, ByVal data As String, ByVal name As String)
+    Public Sub Put(ByVal root As String, ByVal folder As String, ByVal data As String, ByVal name As String)
         Directory.CreateDirectory(Path.Combine(root, folder))
         File.Copy(Path.Combine(Output, "data", data), Path.Combine(root, folder, name))
+    End Sub
+
+    ''' <summary>Runs a job while a folder stands where its file is written.</summary>
+    Public Sub Blocked(ByVal file As String, ByVal job As Action)
+        System.IO.File.Delete(file)
+        Directory.CreateDirectory(file)
+        Try
+            job()
+        Finally
+            Directory.Delete(file)
+        End Try
     End Sub
 
     ''' <summary>Every folder below root, relative to it, in name order.</summary>

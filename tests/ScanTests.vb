@@ -43,7 +43,10 @@ Public Class ScanTests
     <Fact>
     Public Sub CheckBitratesListsEachAlbumWithItsNewName()
         Dim messages As New List(Of String)
-        Assert.Equal({"Artist\Album One [128]", "Artist\Album Two [192]", "Mixed [128-192]", "VBR Album [VBR 105]"}, CheckBitrates(False, messages))
+        ' A VBR file at a listed rate, then a constant one: the album stays VBR.
+        Put(root, "Late CBR", "vbr48.mp3", "a.mp3")
+        Put(root, "Late CBR", "128.mp3", "b.mp3")
+        Assert.Equal({"Artist\Album One [128]", "Artist\Album Two [192]", "Late CBR [VBR 128]", "Mixed [128-192]", "VBR Album [VBR 105]"}, CheckBitrates(False, messages))
         Assert.Equal({"Done: All albums processed."}, messages)
         Assert.Contains("Album Two [128]", Folders(root)(2))
     End Sub
@@ -61,6 +64,9 @@ Public Class ScanTests
         Assert.Equal({"", "All albums in folder " & root, "", "Artist\Album One [128]", "Artist\Album Two [192]", "Mixed [128-192]", "VBR Album [VBR 105]"},
                      File.ReadAllLines(Path.Combine(Output, "C:", "checked albums.txt")))
         Assert.StartsWith("Album list saved: ", messages(1))
+        ' A list that can't be written is reported, not thrown.
+        Blocked(Path.Combine(Output, "C:", "checked albums.txt"), Sub() CheckBitrates(True, messages))
+        Assert.StartsWith("Album list not saved: The list could not be saved as C:\checked albums.txt.", messages(3))
     End Sub
 
     <Fact>
@@ -72,7 +78,7 @@ Public Class ScanTests
     <Fact>
     Public Sub WriteNewAlbumsOnlyLeavesTaggedSubfolders()
         Assert.Equal({"Done: All albums processed."}, Run("MenuItem7_Click").Skip(1))
-        Assert.Equal({"Artist", "Artist/Album One [128]", "Artist/Album Two [128]", "Mixed [128-192]", "Scans", "VBR Album [VBR 105]"}, Folders(root))
+        Assert.Equal({"Artist", "Artist/Album One [128]", "Artist/Album Two [128]", "Mixed [128-192]", "Scans", "VBR Album"}, Folders(root))
     End Sub
 
     <Fact>
@@ -101,5 +107,14 @@ Public Class ScanTests
         answers.Dispose()
         Assert.Equal({"Artist\Album One", "Artist\Album Two [128]", "Mixed", "VBR Album"}, File.ReadAllLines(Path.Combine(Output, "C:", "albumlist.txt")))
         Assert.StartsWith("Album list saved: ", answers.Messages.Single())
+        Blocked(Path.Combine(Output, "C:", "albumlist.txt"), Sub()
+                                                              answers = New Answerer
+                                                              Using main As bitratewriter = NewMain()
+                                                                  main.Dir2.Path = root
+                                                                  main.Menu.MenuItems(0).MenuItems(0).PerformClick()
+                                                              End Using
+                                                              answers.Dispose()
+                                                          End Sub)
+        Assert.StartsWith("Album list not saved: The list could not be saved as C:\albumlist.txt.", answers.Messages.Single())
     End Sub
 End Class
