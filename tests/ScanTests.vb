@@ -97,24 +97,23 @@ Public Class ScanTests
         Assert.Contains("Artist/Album One", Folders(root))
     End Sub
 
-    <Fact>
-    Public Sub SaveAlbumListWritesFoldersWithMp3s()
+    ''' <summary>File > Save album list on root: the messages shown.</summary>
+    Private Function SaveAlbumList() As List(Of String)
         Dim answers As New Answerer
         Using main As bitratewriter = NewMain()
             main.Dir2.Path = root
             main.Menu.MenuItems(0).MenuItems(0).PerformClick()
         End Using
         answers.Dispose()
+        Return answers.Messages
+    End Function
+
+    <Fact>
+    Public Sub SaveAlbumListWritesFoldersWithMp3s()
+        Assert.StartsWith("Album list saved: ", SaveAlbumList().Single())
         Assert.Equal({"Artist\Album One", "Artist\Album Two [128]", "Mixed", "VBR Album"}, File.ReadAllLines(Path.Combine(Output, "C:", "albumlist.txt")))
-        Assert.StartsWith("Album list saved: ", answers.Messages.Single())
-        Blocked(Path.Combine(Output, "C:", "albumlist.txt"), Sub()
-                                                              answers = New Answerer
-                                                              Using main As bitratewriter = NewMain()
-                                                                  main.Dir2.Path = root
-                                                                  main.Menu.MenuItems(0).MenuItems(0).PerformClick()
-                                                              End Using
-                                                              answers.Dispose()
-                                                          End Sub)
-        Assert.StartsWith("Album list not saved: The list could not be saved as C:\albumlist.txt.", answers.Messages.Single())
+        Dim messages As List(Of String) = Nothing
+        Blocked(Path.Combine(Output, "C:", "albumlist.txt"), Sub() messages = SaveAlbumList())
+        Assert.StartsWith("Album list not saved: The list could not be saved as C:\albumlist.txt.", messages.Single())
     End Sub
 End Class
