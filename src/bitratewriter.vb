@@ -162,19 +162,16 @@ Public Class bitratewriter
         End If
     End Sub
     Private Sub write_bitrates()
-        Dim valid As Boolean = True
-
         Me.Cursor = Cursors.WaitCursor
 
         Dim bo As New busybox
         Dim i, j, x As Integer
-        Dim albumpath, filename, hasbitrate As String
+        Dim albumpath, filename, filebitrate As String
         Dim bitrate As Integer
         Dim slashpos As Integer
         Dim start As Boolean
         Dim treatedfilepath As Object
-        Dim encrypted As Object
-        Dim error_encrypted As Boolean
+        Dim rename_failed As Boolean
 
         bo.Owner = Me
         bo.Show()
@@ -244,9 +241,9 @@ Public Class bitratewriter
             bo.Text = "Processing album " & List1.Items.Count - (x + 1) + 1 & " of " & List1.Items.Count
             bo.Update()
 
-            Dim higherbitrate As String = ""
-            Dim lowerbitrate As String = ""
-            Dim is_vbr As Boolean = False
+            Dim lowbitrate As String = ""
+            Dim highbitrate As String = ""
+            Dim no_mp3 As Boolean = False
             Dim has_vbr As Boolean = False
 
 
@@ -254,7 +251,7 @@ Public Class bitratewriter
 
             Try
 
-                File1.Path() = albumpath
+                File1.Path = albumpath
 
                 If File1.Items.Count > 0 Then
 
@@ -266,7 +263,7 @@ Public Class bitratewriter
                         If InStr(filename, ".mp3") Or InStr(filename, ".MP3") Then
                             filename = List1.Items(x) & "\" & filename
 
-                            hasbitrate = ""
+                            filebitrate = ""
                             ' A file that can't be read is passed over; the album's other files
                             ' are still read.
                             Try
@@ -274,27 +271,26 @@ Public Class bitratewriter
                             Catch
                                 Continue For
                             End Try
-                            hasbitrate = file.MPEGHeader.Bitrate
+                            filebitrate = file.MPEGHeader.Bitrate
 
                             ' One file with a VBR header makes the album VBR.
                             If file.MPEGHeader.VBR Then has_vbr = True
 
-                            If bitrate_is_vbr(hasbitrate) Then has_vbr = True
+                            If bitrate_is_vbr(filebitrate) Then has_vbr = True
 
-                            If higherbitrate = "" Then higherbitrate = hasbitrate
-                            If lowerbitrate = "" Then lowerbitrate = hasbitrate
+                            If lowbitrate = "" Then lowbitrate = filebitrate
+                            If highbitrate = "" Then highbitrate = filebitrate
 
-                            ' Despite the names, higherbitrate keeps the smallest rate seen and
-                            ' lowerbitrate the largest. For files at 128, 192 and 160 this leaves
-                            ' higherbitrate "128" and lowerbitrate "192".
-                            If Val(higherbitrate) > Val(hasbitrate) Then higherbitrate = hasbitrate
-                            If Val(lowerbitrate) < Val(hasbitrate) Then lowerbitrate = hasbitrate
+                            ' For files at 128, 192 and 160 this leaves lowbitrate "128" and
+                            ' highbitrate "192".
+                            If Val(lowbitrate) > Val(filebitrate) Then lowbitrate = filebitrate
+                            If Val(highbitrate) < Val(filebitrate) Then highbitrate = filebitrate
 
                             ' Once either extreme is not a configured bitrate the album counts as
                             ' VBR, and both values collapse to the smallest rate, which
                             ' writeformat(2) then uses.
-                            If bitrate_is_vbr(Val(higherbitrate)) Then has_vbr = True : lowerbitrate = higherbitrate
-                            If bitrate_is_vbr(Val(lowerbitrate)) Then has_vbr = True : lowerbitrate = higherbitrate
+                            If bitrate_is_vbr(Val(lowbitrate)) Then has_vbr = True : highbitrate = lowbitrate
+                            If bitrate_is_vbr(Val(highbitrate)) Then has_vbr = True : highbitrate = lowbitrate
 
                         End If
 
@@ -307,26 +303,24 @@ Public Class bitratewriter
             End Try
 
             ' No MP3 was read, either because there is none or because the first read threw. Such
-            ' folders are left unrenamed; is_vbr here only means skip.
-            If higherbitrate = "" And lowerbitrate = "" Then
+            ' folders are left unrenamed.
+            If lowbitrate = "" And highbitrate = "" Then
 
-                is_vbr = True
+                no_mp3 = True
 
             End If
 
-            If is_vbr = valid Then
-            Else
+            If Not no_mp3 Then
 
-                encrypted = albumpath
-                slashpos = InStrRev(encrypted, "\")
+                slashpos = InStrRev(albumpath, "\")
                 ' The folder's own name after the last backslash: "D:\Music\Album [192]" gives
                 ' "Album [192]".
-                treatedfilepath = Microsoft.VisualBasic.Right(encrypted, Len(encrypted) - slashpos)
+                treatedfilepath = Microsoft.VisualBasic.Right(albumpath, Len(albumpath) - slashpos)
 
                 ' start is always False, so the stripping block below always runs.
                 start = False
 
-                If start = valid Then
+                If start Then
                 Else
                     For i = 1 To nrofdetectformats
                         If InStr(treatedfilepath, "vbr") > 0 Or InStr(treatedfilepath, "VBR") Then
@@ -358,32 +352,32 @@ Public Class bitratewriter
                             If InStr(treatedfilepath, token) > 0 Then treatedfilepath = Replace(treatedfilepath, token, "")
                         Next i
                     Next bitrate
-                    If higherbitrate = lowerbitrate Or has_vbr Then
+                    If lowbitrate = highbitrate Or has_vbr Then
                         If has_vbr Then
-                            token = Replace(writeformat(2), "bitrate", lowerbitrate)
+                            token = Replace(writeformat(2), "bitrate", highbitrate)
                             ' Trim drops whitespace left where an old tag was stripped before the
                             ' new tag is appended. If writeformat(1) were " [bitrate]", "Album
                             ' [160]" would become "Album" and then "Album [192]".
                             treatedfilepath = Trim(treatedfilepath) & token
                         Else
-                            token = Replace(writeformat(1), "bitrate", higherbitrate)
+                            token = Replace(writeformat(1), "bitrate", lowbitrate)
                             treatedfilepath = Trim(treatedfilepath) & token
                         End If
                     Else
                         ' Range tag is written low to high: with the example rates above,
                         ' lowbitrate becomes 128 and highbitrate 192.
-                        token = Replace(writeformat(3), "lowbitrate", higherbitrate)
-                        token = Replace(token, "highbitrate", lowerbitrate)
+                        token = Replace(writeformat(3), "lowbitrate", lowbitrate)
+                        token = Replace(token, "highbitrate", highbitrate)
                         treatedfilepath = Trim(treatedfilepath) & token
                     End If
 
                 End If
 
                 Try
-                    If lowerbitrate <> "" Then
+                    If highbitrate <> "" Then
                         ' slashpos keeps the trailing backslash of the parent path.
-                        treatedfilepath = (Microsoft.VisualBasic.Left(encrypted, slashpos)) + treatedfilepath
-                        FileSystem.Rename(encrypted, treatedfilepath)
+                        treatedfilepath = Microsoft.VisualBasic.Left(albumpath, slashpos) + treatedfilepath
+                        FileSystem.Rename(albumpath, treatedfilepath)
                     End If
                 Catch ex As Exception
 
@@ -398,7 +392,7 @@ Public Class bitratewriter
                                         "Possible reasons:" & vbCrLf & vbCrLf & _
                                         "- A folder with that name already exists." & vbCrLf & _
                                         "- The folder is write protected.", "Warning")
-                        error_encrypted = True
+                        rename_failed = True
                     End If
                 End Try
 
@@ -411,18 +405,16 @@ Public Class bitratewriter
         bo.Close()
 
         Dim ds As String
-        If error_encrypted = valid Then
+        If rename_failed Then
             ds = "All albums processed, but there where errors."
         Else
-            ds = ds & "All albums processed."
+            ds = "All albums processed."
         End If
 
         MessageBox.Show((Me), ds, "Done")
 
     End Sub
     Private Sub update_bitrates()
-        Dim valid As Boolean = True
-
         Me.Cursor = Cursors.WaitCursor
 
         Dim bo As New busybox
@@ -432,8 +424,7 @@ Public Class bitratewriter
         Dim slashpos As Integer
         Dim start As Boolean
         Dim treatedfilepath As Object
-        Dim encrypted As Object
-        Dim error_encrypted As Boolean
+        Dim rename_failed As Boolean
 
         bo.Owner = Me
         bo.Show()
@@ -457,7 +448,7 @@ Public Class bitratewriter
         Next i
 
         For i = 0 To (Dir1.DirListCount - 1)
-            If hasbitrate(Dir1.DirList(i)) = valid Then Continue For
+            If hasbitrate(Dir1.DirList(i)) Then Continue For
             List1.Items.Add(Dir1.DirList(i))
         Next i
 
@@ -471,7 +462,7 @@ Public Class bitratewriter
                 Application.DoEvents()
                 For i = 0 To (Dir1.DirListCount - 1)
                     ' A tagged folder is not added, so nothing under it is walked either.
-                    If hasbitrate(Dir1.DirList(i)) = valid Then Continue For
+                    If hasbitrate(Dir1.DirList(i)) Then Continue For
                     List1.Items.Add(Dir1.DirList(i))
                 Next i
 
@@ -497,16 +488,16 @@ Public Class bitratewriter
             bo.Text = "Processing album " & List1.Items.Count - (x + 1) + 1 & " of " & List1.Items.Count
             bo.Update()
 
-            Dim higherbitrate As String = ""
-            Dim lowerbitrate As String = ""
-            Dim is_vbr As Boolean = False
+            Dim lowbitrate As String = ""
+            Dim highbitrate As String = ""
+            Dim no_mp3 As Boolean = False
             Dim has_vbr As Boolean = False
 
             albumpath = List1.Items(x)
 
             Try
 
-                File1.Path() = albumpath
+                File1.Path = albumpath
 
                 If File1.Items.Count > 0 Then
 
@@ -528,14 +519,14 @@ Public Class bitratewriter
 
                             If bitrate_is_vbr(filebitrate) Then has_vbr = True
 
-                            If higherbitrate = "" Then higherbitrate = filebitrate
-                            If lowerbitrate = "" Then lowerbitrate = filebitrate
+                            If lowbitrate = "" Then lowbitrate = filebitrate
+                            If highbitrate = "" Then highbitrate = filebitrate
 
-                            If Val(higherbitrate) > Val(filebitrate) Then higherbitrate = filebitrate
-                            If Val(lowerbitrate) < Val(filebitrate) Then lowerbitrate = filebitrate
+                            If Val(lowbitrate) > Val(filebitrate) Then lowbitrate = filebitrate
+                            If Val(highbitrate) < Val(filebitrate) Then highbitrate = filebitrate
 
-                            If bitrate_is_vbr(Val(higherbitrate)) Then has_vbr = True : lowerbitrate = higherbitrate
-                            If bitrate_is_vbr(Val(lowerbitrate)) Then has_vbr = True : lowerbitrate = higherbitrate
+                            If bitrate_is_vbr(Val(lowbitrate)) Then has_vbr = True : highbitrate = lowbitrate
+                            If bitrate_is_vbr(Val(highbitrate)) Then has_vbr = True : highbitrate = lowbitrate
 
                         End If
 
@@ -547,22 +538,20 @@ Public Class bitratewriter
 
             End Try
 
-            If higherbitrate = "" And lowerbitrate = "" Then
+            If lowbitrate = "" And highbitrate = "" Then
 
-                is_vbr = True
+                no_mp3 = True
 
             End If
 
-            If is_vbr = valid Then
-            Else
+            If Not no_mp3 Then
 
-                encrypted = albumpath
-                slashpos = InStrRev(encrypted, "\")
-                treatedfilepath = Microsoft.VisualBasic.Right(encrypted, Len(encrypted) - slashpos)
+                slashpos = InStrRev(albumpath, "\")
+                treatedfilepath = Microsoft.VisualBasic.Right(albumpath, Len(albumpath) - slashpos)
 
                 start = False
 
-                If start = valid Then
+                If start Then
                 Else
                     For i = 1 To nrofdetectformats
                         If InStr(treatedfilepath, "vbr") > 0 Or InStr(treatedfilepath, "VBR") Then
@@ -588,26 +577,26 @@ Public Class bitratewriter
                             If InStr(treatedfilepath, token) > 0 Then treatedfilepath = Replace(treatedfilepath, token, "")
                         Next i
                     Next bitrate
-                    If higherbitrate = lowerbitrate Or has_vbr Then
+                    If lowbitrate = highbitrate Or has_vbr Then
                         If has_vbr Then
-                            token = Replace(writeformat(2), "bitrate", lowerbitrate)
+                            token = Replace(writeformat(2), "bitrate", highbitrate)
                             treatedfilepath = Trim(treatedfilepath) & token
                         Else
-                            token = Replace(writeformat(1), "bitrate", higherbitrate)
+                            token = Replace(writeformat(1), "bitrate", lowbitrate)
                             treatedfilepath = Trim(treatedfilepath) & token
                         End If
                     Else
-                        token = Replace(writeformat(3), "lowbitrate", higherbitrate)
-                        token = Replace(token, "highbitrate", lowerbitrate)
+                        token = Replace(writeformat(3), "lowbitrate", lowbitrate)
+                        token = Replace(token, "highbitrate", highbitrate)
                         treatedfilepath = Trim(treatedfilepath) & token
                     End If
 
                 End If
 
                 Try
-                    If lowerbitrate <> "" Then
-                        treatedfilepath = (Microsoft.VisualBasic.Left(encrypted, slashpos)) + treatedfilepath
-                        FileSystem.Rename(encrypted, treatedfilepath)
+                    If highbitrate <> "" Then
+                        treatedfilepath = Microsoft.VisualBasic.Left(albumpath, slashpos) + treatedfilepath
+                        FileSystem.Rename(albumpath, treatedfilepath)
                     End If
                 Catch ex As Exception
 
@@ -620,7 +609,7 @@ Public Class bitratewriter
                                         "Possible reasons:" & vbCrLf & vbCrLf & _
                                         "- A folder with that name already exists." & vbCrLf & _
                                         "- The folder is write protected.", "Warning")
-                        error_encrypted = True
+                        rename_failed = True
                     End If
                 End Try
 
@@ -633,10 +622,10 @@ Public Class bitratewriter
         bo.Close()
 
         Dim ds As String
-        If error_encrypted = valid Then
+        If rename_failed Then
             ds = "All albums processed, but there where errors."
         Else
-            ds = ds & "All albums processed."
+            ds = "All albums processed."
         End If
 
         MessageBox.Show((Me), ds, "Done")
@@ -644,13 +633,12 @@ Public Class bitratewriter
     End Sub
     Private Sub remove_bitrates()
 
-        Dim break As Boolean = True
         Me.Cursor = Cursors.WaitCursor
 
         Dim bo As New busybox
         Dim i, j, x, bitrate As Integer
         Dim slashpos As Long
-        Dim error_encrypted As Boolean
+        Dim rename_failed As Boolean
         bo.Owner = Me
         bo.Show()
 
@@ -705,19 +693,18 @@ Public Class bitratewriter
             bo.Update()
             bo.Refresh()
 
-            Dim encrypted As String
-            Dim wipped_object, treatedfilepath As Object
+            Dim albumpath As String
+            Dim treatedfilepath As Object
 
 
-            encrypted = List1.Items(x)
-            wipped_object = encrypted
-            slashpos = InStrRev(wipped_object, "\")
-            treatedfilepath = Microsoft.VisualBasic.Right(wipped_object, Len(wipped_object) - slashpos)
+            albumpath = List1.Items(x)
+            slashpos = InStrRev(albumpath, "\")
+            treatedfilepath = Microsoft.VisualBasic.Right(albumpath, Len(albumpath) - slashpos)
 
             checking = False
 
             ' checking is always False, so every folder goes through stripping and rename.
-            If checking = break Then
+            If checking Then
             Else
 
                 For bitrate = 1 To nrofdetectformats
@@ -748,18 +735,17 @@ Public Class bitratewriter
 
                 Try
                     ' Every folder is passed to Rename, including ones whose name did not change.
-                    treatedfilepath = (Microsoft.VisualBasic.Left(wipped_object, slashpos)) + treatedfilepath
-                    FileSystem.Rename(wipped_object, treatedfilepath)
+                    treatedfilepath = Microsoft.VisualBasic.Left(albumpath, slashpos) + treatedfilepath
+                    FileSystem.Rename(albumpath, treatedfilepath)
                 Catch ex As Exception
                     ' A rename to the unchanged name fails silently, as in write_bitrates.
-                    If wipped_object = treatedfilepath Then Exit Try
-                    MessageBox.Show((Me), "Album: " & vbCrLf & wipped_object & vbCrLf & vbCrLf & _
+                    If albumpath = treatedfilepath Then Exit Try
+                    MessageBox.Show((Me), "Album: " & vbCrLf & albumpath & vbCrLf & vbCrLf & _
                         "Could not be renamed to:" & vbCrLf & treatedfilepath & vbCrLf & vbCrLf & _
                         "Possible reasons:" & vbCrLf & vbCrLf & _
                         "- A folder with that name already exists." & vbCrLf & _
                         "- The folder is write protected.", "Warning")
-                    error_encrypted = True
-                    error_encrypted = True
+                    rename_failed = True
                 End Try
 
             End If
@@ -770,7 +756,7 @@ Public Class bitratewriter
         bo.Close()
 
         Dim ds As String
-        If error_encrypted = break Then
+        If rename_failed Then
             ds = "All detected bitrates removed, but there where errors."
         Else
             ds = "All detected bitrates removed."
@@ -842,8 +828,8 @@ Public Class bitratewriter
     End Sub
     Private Sub write_albumlist()
 
-        Dim o As Object
-        Dim z As Boolean
+        Dim folder As Object
+        Dim hasmp3 As Boolean
         Dim i As Integer
         Dim linedata As String
 
@@ -851,31 +837,31 @@ Public Class bitratewriter
 
         Try
             ' FileMode.Create overwrites any existing list at this fixed path.
-            Using filepath As New System.IO.FileStream("C:\albumlist.txt", System.IO.FileMode.Create), streamwriter As New System.IO.StreamWriter(filepath)
+            Using fs As New System.IO.FileStream("C:\albumlist.txt", System.IO.FileMode.Create), streamwriter As New System.IO.StreamWriter(fs)
 
-                For Each o In List1.Items
+                For Each folder In List1.Items
 
-                    File1.Path = o.ToString
+                    File1.Path = folder.ToString
 
-                    z = False
+                    hasmp3 = False
 
                     For i = 0 To File1.Items.Count - 1
                         ' LCase makes the extension check case-insensitive, unlike the check in the write
                         ' routines.
-                        If InStr(LCase(File1.Items(i)), ".mp3") Then z = True
+                        If InStr(LCase(File1.Items(i)), ".mp3") Then hasmp3 = True
                     Next
 
-                    If z = True Then
+                    If hasmp3 Then
 
                         ' Lines are written relative to the selected folder. A drive root already
                         ' ends in a backslash.
-                        linedata = Replace(o.ToString, Dir2.Path.TrimEnd("\"c) & "\", "")
+                        linedata = Replace(folder.ToString, Dir2.Path.TrimEnd("\"c) & "\", "")
 
                         streamwriter.WriteLine(linedata)
 
                     End If
 
-                Next o
+                Next folder
 
             End Using
         Catch ex As Exception
