@@ -22,14 +22,13 @@ Public Class checkbitrates
         ' For quicker processing it is not checked if a directory given by the user is
         ' an album dir, as only dirs with mp3 files will be processed anyhow.
         '-------------------------------------------------------------------------------
-        Dim bitratenr, formatnr, lownr, highnr, itemnr, filenr, i, temp As Integer
+        Dim bitratenr, formatnr, lownr, highnr, itemnr, filenr, i, slashpos As Integer
         Dim act, filename, currentdir, filedetected, replacewith As String
-        Dim lowbitrate, highbitrate, folder2 As String
-        Dim A_folder, vbrinalbum, donotrelease, vertoshv As Boolean
-        Dim arr, folder, vertv As Object
+        Dim lowbitrate, highbitrate, parentfolder As String
+        Dim no_mp3, vbrinalbum, donotrelease As Boolean
+        Dim folder, startfolder As Object
         Dim Mp3_file1 As cMP3File
 
-        vertoshv = True
         ' Shows the form before the long scan, because Load runs before the form would
         ' otherwise appear.
         Me.Show()
@@ -45,12 +44,12 @@ Public Class checkbitrates
         List1.Items.Clear()
         List2.Items.Clear()
         Dim bitratewriter1 As New bitratewriter
-        ' selectedfolder is read from the bitratewriter type, not from bitratewriter1. vertv
+        ' selectedfolder is read from the bitratewriter type, not from bitratewriter1. startfolder
         ' must match the form of the List1 paths, because it is removed from them as text at
         ' the end.
-        vertv = bitratewriter.selectedfolder
-        Dir1.Path = vertv
-        Label2.Text = "All albums in folder " & vertv
+        startfolder = bitratewriter.selectedfolder
+        Dir1.Path = startfolder
+        Label2.Text = "All albums in folder " & startfolder
         Me.Refresh()
         Dir1.Refresh()
         '-------------------------------------------------------------------------------
@@ -120,7 +119,7 @@ Public Class checkbitrates
             busybox1.Refresh()
             lowbitrate = ""
             highbitrate = ""
-            A_folder = False
+            no_mp3 = False
             vbrinalbum = False
             folder = ""
             currentdir = List1.Items(itemnr)
@@ -193,18 +192,17 @@ Public Class checkbitrates
                 '-------------------------------------------------------------------------
                 '  No mp3 files were found, this is not an mp3 directory
                 '-------------------------------------------------------------------------
-                A_folder = True
+                no_mp3 = True
             End If
-            If A_folder = False Then
+            If Not no_mp3 Then
                 '-------------------------------------------------------------------------
                 ' Split the path into the parent folder and the album folder name.
                 '-------------------------------------------------------------------------
-                arr = currentdir
-                ' For "D:\Music\Artist\Album", temp points at the last "\". folder becomes
-                ' "Album" and folder2 becomes "D:\Music\Artist\".
-                temp = InStrRev(arr, "\")
-                folder = Microsoft.VisualBasic.Right(arr, Len(arr) - temp)
-                folder2 = Microsoft.VisualBasic.Left(arr, temp)
+                ' For "D:\Music\Artist\Album", slashpos points at the last "\". folder becomes
+                ' "Album" and parentfolder becomes "D:\Music\Artist\".
+                slashpos = InStrRev(currentdir, "\")
+                folder = Microsoft.VisualBasic.Right(currentdir, Len(currentdir) - slashpos)
+                parentfolder = Microsoft.VisualBasic.Left(currentdir, slashpos)
                 donotrelease = False
                 ' donotrelease is set to False just above, so this block always runs.
                 If donotrelease = False Then
@@ -249,11 +247,11 @@ Public Class checkbitrates
                             End If
                         Next formatnr
                     Next bitratenr
-                    ' vertoshv is always True, so this tests whether VBR was seen. VBR wins
-                    ' over an equal low and high, and writeformat(2) uses highbitrate, which
-                    ' the rate checks above make equal to lowbitrate when a rate is not listed.
-                    If lowbitrate = highbitrate Or vbrinalbum = vertoshv Then
-                        If vbrinalbum = vertoshv Then
+                    ' VBR wins over an equal low and high, and writeformat(2) uses highbitrate,
+                    ' which the rate checks above make equal to lowbitrate when a rate is not
+                    ' listed.
+                    If lowbitrate = highbitrate Or vbrinalbum Then
+                        If vbrinalbum Then
                             replacewith = Replace(bitratewriter.writeformat(2), "bitrate", highbitrate)
                             folder = Trim(folder) & replacewith
                         Else
@@ -271,10 +269,10 @@ Public Class checkbitrates
             ' Add the album with its new bitrate name to the folders listbox now
             '-------------------------------------------------------------------------
             If folder <> "" Then
-                ' Strips the selected folder so entries are relative. With vertv "D:\Music"
-                ' and folder2 "D:\Music\Artist\" this gives "Artist\Album...". An album
-                ' directly in vertv gets no prefix.
-                folders.Items.Add(Replace(folder2, vertv.TrimEnd("\"c) + "\", "") + folder)
+                ' Strips the selected folder so entries are relative. With startfolder "D:\Music"
+                ' and parentfolder "D:\Music\Artist\" this gives "Artist\Album...". An album
+                ' directly in startfolder gets no prefix.
+                folders.Items.Add(Replace(parentfolder, startfolder.TrimEnd("\"c) + "\", "") + folder)
                 folders.Refresh()
             End If
         Next itemnr
@@ -303,14 +301,14 @@ Public Class checkbitrates
         Me.Cursor = Cursors.WaitCursor
         Try
             ' Disposing the writer flushes its buffer into fs before the stream is closed.
-            Using fs As New System.IO.FileStream("C:\checked albums.txt", FileMode.Create), way_out As New System.IO.StreamWriter(fs)
-                way_out.WriteLine("")
-                way_out.WriteLine(Label2.Text)
-                way_out.WriteLine("")
+            Using fs As New System.IO.FileStream("C:\checked albums.txt", FileMode.Create), writer As New System.IO.StreamWriter(fs)
+                writer.WriteLine("")
+                writer.WriteLine(Label2.Text)
+                writer.WriteLine("")
                 ' folders is Sorted, so the file lists albums in sorted order after the header lines.
                 For Each albumitem In folders.Items
                     albumline = albumitem.ToString
-                    way_out.WriteLine(albumline)
+                    writer.WriteLine(albumline)
                 Next
             End Using
         Catch ex As Exception
